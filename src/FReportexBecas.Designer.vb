@@ -1,0 +1,82 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FReportexBecas
+    Inherits System.Windows.Forms.Form
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: el Diseñador de Windows Forms necesita el siguiente procedimiento
+    'Se puede modificar usando el Diseñador de Windows Forms.  
+    'No lo modifique con el editor de código.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim ReportDataSource4 As Microsoft.Reporting.WinForms.ReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource()
+        Me.PIFI_RegresaDatosReporteBindingSource = New System.Windows.Forms.BindingSource(Me.components)
+        Me.DataSet1 = New IndicadoresPIFI.DataSet1()
+        Me.ReportViewer1 = New Microsoft.Reporting.WinForms.ReportViewer()
+        Me.PIFI_RegresaDatosReporteTableAdapter = New IndicadoresPIFI.DataSet1TableAdapters.PIFI_RegresaDatosReporteTableAdapter()
+        CType(Me.PIFI_RegresaDatosReporteBindingSource, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DataSet1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'PIFI_RegresaDatosReporteBindingSource
+        '
+        Me.PIFI_RegresaDatosReporteBindingSource.DataMember = "PIFI_RegresaDatosReporte"
+        Me.PIFI_RegresaDatosReporteBindingSource.DataSource = Me.DataSet1
+        '
+        'DataSet1
+        '
+        Me.DataSet1.DataSetName = "DataSet1"
+        Me.DataSet1.SchemaSerializationMode = System.Data.SchemaSerializationMode.IncludeSchema
+        '
+        'ReportViewer1
+        '
+        Me.ReportViewer1.Dock = System.Windows.Forms.DockStyle.Fill
+        ReportDataSource4.Name = "DataSet1_PIFI_RegresaDatosReporte"
+        ReportDataSource4.Value = Me.PIFI_RegresaDatosReporteBindingSource
+        Me.ReportViewer1.LocalReport.DataSources.Add(ReportDataSource4)
+        Me.ReportViewer1.LocalReport.ReportEmbeddedResource = "IndicadoresPIFI.ReportexBecas.rdlc"
+        Me.ReportViewer1.Location = New System.Drawing.Point(0, 0)
+        Me.ReportViewer1.Name = "ReportViewer1"
+        Me.ReportViewer1.Size = New System.Drawing.Size(695, 776)
+        Me.ReportViewer1.TabIndex = 0
+        '
+        'PIFI_RegresaDatosReporteTableAdapter
+        '
+        Me.PIFI_RegresaDatosReporteTableAdapter.ClearBeforeFill = True
+        '
+        'FReportexBecas
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(695, 776)
+        Me.Controls.Add(Me.ReportViewer1)
+        Me.MinimumSize = New System.Drawing.Size(711, 812)
+        Me.Name = "FReportexBecas"
+        Me.ShowIcon = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Reporte Becas LICENCIATURA"
+        Me.TopMost = True
+        CType(Me.PIFI_RegresaDatosReporteBindingSource, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DataSet1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ReportViewer1 As Microsoft.Reporting.WinForms.ReportViewer
+    Friend WithEvents PIFI_RegresaDatosReporteBindingSource As System.Windows.Forms.BindingSource
+    Friend WithEvents DataSet1 As IndicadoresPIFI.DataSet1
+    Friend WithEvents PIFI_RegresaDatosReporteTableAdapter As IndicadoresPIFI.DataSet1TableAdapters.PIFI_RegresaDatosReporteTableAdapter
+End Class
