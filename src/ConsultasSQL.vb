@@ -183,4 +183,15 @@ Module ConsultasSQL
 
         Return _consultor.Ejecutar(nombreSP, True, SqlHelper.Enumeradores.TipoResultado.DataSet, parametros)
     End Function
+
+    Friend Function RegresaDatosReporte(ByVal GCOH As Decimal?, ByVal grado As String, ByVal fechaCohorte As Date?) As DataTable
+        Dim nombreSP As String = "PIFI_RegresaDatosReporte"
+        Dim parametros As New Dictionary(Of String, Object)
+
+        parametros.Add("@GCOH", GCOH)
+        parametros.Add("@grado", grado)
+        parametros.Add("@fecha_cohorte", fechaCohorte)
+
+        Return _consultor.Ejecutar(nombreSP, True, SqlHelper.Enumeradores.TipoResultado.DataTable, parametros)
+    End Function
 End Module

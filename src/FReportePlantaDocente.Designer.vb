@@ -38,7 +38,7 @@ Partial Class FReportePlantaDocente
         ReportDataSource1.Name = "DataSet1_PIFI_RegresaDatosReporte"
         ReportDataSource1.Value = Me.PIFI_RegresaDatosReporteBindingSource
         Me.ReportViewer1.LocalReport.DataSources.Add(ReportDataSource1)
-        Me.ReportViewer1.LocalReport.ReportEmbeddedResource = "IndicadoresPIFI.ReportexTasasAparentes.rdlc"
+        Me.ReportViewer1.LocalReport.ReportEmbeddedResource = "IndicadoresPIFI.ReportePlantaDocente.rdlc"
         Me.ReportViewer1.Location = New System.Drawing.Point(0, 0)
         Me.ReportViewer1.Name = "ReportViewer1"
         Me.ReportViewer1.Size = New System.Drawing.Size(695, 776)
@@ -65,10 +65,10 @@ Partial Class FReportePlantaDocente
         Me.ClientSize = New System.Drawing.Size(695, 776)
         Me.Controls.Add(Me.ReportViewer1)
         Me.MaximumSize = New System.Drawing.Size(711, 812)
-        Me.Name = "FReportexTasasAparentes"
+        Me.Name = "FReportePlantaDocente"
         Me.ShowIcon = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Reporte TASAS APARENTES"
+        Me.Text = "Reporte PLANTA DOCENTE"
         Me.TopMost = True
         CType(Me.DataSet1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PIFI_RegresaDatosReporteBindingSource, System.ComponentModel.ISupportInitialize).EndInit()
