@@ -1,5 +1,3 @@
-Imports IndicadoresPIFI.DataSet1TableAdapters
-
 Public Class ConsultasTests
     <Fact>
     Public Sub Regresa_PeriodoLectivo_da_el_del_grado_o_Nothing()

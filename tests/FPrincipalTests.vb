@@ -1,10 +1,4 @@
-Imports System.IO
-
 Public Class FPrincipalTests
-    Private Shared Function Guardados() As String
-        Return String.Join(" ", Filas(Consulta("SELECT COUNT(*) FROM PIFI_ReportexGeneracion UNION ALL SELECT COUNT(*) FROM PIFI_Reporte_IndicadoresEducativos")))
-    End Function
-
     ''' <summary>Sets the inputs on a shown main window and clicks Calcular, accepting the first cut date.</summary>
     Private Shared Sub Calcula(principal As FPrincipal, grado As String)
         principal.Show()
@@ -51,7 +45,7 @@ Public Class FPrincipalTests
             Calcula(principal, "D")
             Assert.False(principal.gbxReportes.Enabled)
             Assert.Equal("No hay periodo lectivo para el grado D.", principal.lbEstado.Text)
-            Assert.Equal("0 0", Guardados())
+            Assert.Equal({"0", "0"}, Filas(Consulta("SELECT COUNT(*) FROM PIFI_ReportexGeneracion UNION ALL SELECT COUNT(*) FROM PIFI_Reporte_IndicadoresEducativos")))
         End Using
     End Sub
 End Class

@@ -1,5 +1,3 @@
-Imports Microsoft.Reporting.WinForms
-
 Public Class ReportesTests
     ''' <summary>
     ''' Each window is created as the program creates it, with its constructor's values: the key of

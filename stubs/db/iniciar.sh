@@ -4,7 +4,7 @@
 # loads the tables and procedures, then the sample.
 set -e
 cd "$(dirname "$0")"
-if ! mariadb-admin ping --silent 2>/dev/null; then
+if ! mariadb-admin ping >/dev/null 2>&1; then
   service mariadb start >/dev/null
 fi
 mariadb <<'SQL'
