@@ -320,23 +320,21 @@ Module Compartida
                         For a As Int16 = 0 To lista_carrxsex.Count - 1
                             itemCARRXSEX = DirectCast(lista_carrxsex(a), CARRXSEX)
                             'MEPAA FSC
-                            If Indicador.Grado = claveGrado Then
-                                ' Counts go in entero with decimales -1, and percentage rows
-                                ' elsewhere do the reverse. A failed insert stops the loop, but
-                                ' rows already inserted stay.
-                                If Not PIFI_Reporte_IndicadoresEducativos_Inserta_BD(itemCARRXSEX.indicador,
-                                                                                 Today.Date,
-                                                                                 itemCARRXSEX.cont,
-                                                                                 -1,
-                                                                                 id_pifi_reportexgeneracion,
-                                                                                 itemCARRXSEX.carrera,
-                                                                                 itemCARRXSEX.sexo, 0, Indicador.Grado) Then
-                                    MessageBox.Show("Ocurrio un error, no se completaron los cálculos",
-                                                    "ERROR",
-                                                    MessageBoxButtons.OK,
-                                                    MessageBoxIcon.Error)
-                                    Return False
-                                End If
+                            ' Counts go in entero with decimales -1, and percentage rows
+                            ' elsewhere do the reverse. A failed insert stops the loop, but
+                            ' rows already inserted stay.
+                            If Not PIFI_Reporte_IndicadoresEducativos_Inserta_BD(itemCARRXSEX.indicador,
+                                                                             Today.Date,
+                                                                             itemCARRXSEX.cont,
+                                                                             -1,
+                                                                             id_pifi_reportexgeneracion,
+                                                                             itemCARRXSEX.carrera,
+                                                                             itemCARRXSEX.sexo, 0, claveGrado) Then
+                                MessageBox.Show("Ocurrio un error, no se completaron los cálculos",
+                                                "ERROR",
+                                                MessageBoxButtons.OK,
+                                                MessageBoxIcon.Error)
+                                Return False
                             End If
                         Next a
                     End If
@@ -370,22 +368,18 @@ Module Compartida
                     If lista_carrxsex.Count > 0 Then
                         For a As Int16 = 0 To lista_carrxsex.Count - 1
                             itemCARRXSEX = DirectCast(lista_carrxsex(a), CARRXSEX)
-                            ' Indicador is the last student from the loop above. Its Grado decides
-                            ' whether anything is written and which grado is stored.
-                            If Indicador.Grado = claveGrado Then
-                                If Not PIFI_Reporte_IndicadoresEducativos_Inserta_BD(itemCARRXSEX.indicador,
-                                                                                     Today.Date,
-                                                                                     itemCARRXSEX.cont,
-                                                                                     -1,
-                                                                                     id_pifi_reportexgeneracion,
-                                                                                     itemCARRXSEX.carrera,
-                                                                                     itemCARRXSEX.sexo, 0, Indicador.Grado) Then
-                                    MessageBox.Show("Ocurrio un error, no se completaron los cálculos",
-                                                    "ERROR",
-                                                    MessageBoxButtons.OK,
-                                                    MessageBoxIcon.Error)
-                                    Return False
-                                End If
+                            If Not PIFI_Reporte_IndicadoresEducativos_Inserta_BD(itemCARRXSEX.indicador,
+                                                                                 Today.Date,
+                                                                                 itemCARRXSEX.cont,
+                                                                                 -1,
+                                                                                 id_pifi_reportexgeneracion,
+                                                                                 itemCARRXSEX.carrera,
+                                                                                 itemCARRXSEX.sexo, 0, claveGrado) Then
+                                MessageBox.Show("Ocurrio un error, no se completaron los cálculos",
+                                                "ERROR",
+                                                MessageBoxButtons.OK,
+                                                MessageBoxIcon.Error)
+                                Return False
                             End If
                         Next a
                     End If
@@ -422,8 +416,8 @@ Module Compartida
                     Inserta_lista_MELAA_METLAA(ClaveUnicaAlumnoCarrera, egresadosSet, claveGrado, lista)
                 Next
             Next
+            Calcula_Egreso_Informe_Rector_MELAA(DT_CICL_PER, DT_ALUM_EGRESADOS, lista)
         End If
-        Calcula_Egreso_Informe_Rector_MELAA(DT_CICL_PER, DT_ALUM_EGRESADOS, lista)
         Dim lista2 = lista.ToList
         Return lista2
     End Function

@@ -42,8 +42,8 @@ Friend Class FSeleccionFecha
     End Sub
 
     Private Sub BtnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
-        ' OK tells the caller that fecha and Titulo hold a choice.
-        Me.DialogResult = Windows.Forms.DialogResult.OK
+        ' OK tells the caller that fecha and Titulo hold a choice; with no dates there is none.
+        Me.DialogResult = If(cbxFechaEntero.SelectedIndex >= 0, Windows.Forms.DialogResult.OK, Windows.Forms.DialogResult.Cancel)
         Me.Close()
     End Sub
 

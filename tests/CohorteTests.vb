@@ -51,5 +51,10 @@ Public Class CohorteTests
             Assert.Equal("31/07/2014", dialogo.fecha)
             Assert.Equal("INDICADORES EDUCATIVOS CON FECHA DE CORTE AL 31/07/2014", dialogo.Titulo)
         End Using
+        Using dialogo As New FSeleccionFecha(New FechasCohorte)
+            dialogo.Show()
+            dialogo.btnAceptar.PerformClick()
+            Assert.NotEqual(DialogResult.OK, dialogo.DialogResult)
+        End Using
     End Sub
 End Class

@@ -95,11 +95,13 @@ Public Class ConsultasTests
         Dim rector = PIFI_Calcular_Informe_Rector_BD("L", #8/1/2014#, #7/31/2015#, 7, "MELAA")
         Dim alumnos = rector.Tables(TABLAS_RECTOR.ALUM_CARR)
         Dim lista = Inicia_Insercion_Lista_MELAA(rector.Tables(TABLAS_RECTOR.CICL_PER), alumnos, rector.Tables(TABLAS_RECTOR.ALUM_EGRESADOS), "L"c)
+        lista.Add(New Alumno("5", "A"c, True, False, True, "M"c))
         Assert.True(Insertar_indicadores_lista_MELAA(lista, alumnos, "L"c, 7))
 
         rector = PIFI_Calcular_Informe_Rector_BD("M", #8/1/2014#, #7/31/2015#, 7, "MEPAA")
         alumnos = rector.Tables(TABLAS_RECTOR.ALUM_CARR)
         lista = Inicia_Insercion_Lista_MEPAA(alumnos, rector.Tables(TABLAS_RECTOR.ALUM_EGRESADOS), "01/08/2014", "31/07/2015")
+        lista.Add(New Alumno("5", "A"c, True, False, True, "D"c))
         Assert.True(Insertar_indicadores_lista_MEPAA(lista, alumnos, "M"c, 7))
         Assert.Equal({"MELAA LAE F 2 -1.000", "MEPAA MAE F 1 -1.000"}, Indicadores(7))
     End Sub

@@ -9,6 +9,7 @@ Public Class ListasTests
         Dim alumnos = Tabla("clave_unica,clave_grado", {"1 ", "L"}, {"1", "L"}, {"2", "L"}, {"3", "L"}, {"4", "M"})
         Dim egresados = Tabla("clave_unica,clave_ciclo_escolar,periodo", {"1", "2014", "B"}, {"2", "2013", "B"})
         Assert.Equal({"1A-1", "2A0", "3R0"}, Marcas(Inicia_Insercion_Lista_MELAA(ciclos, alumnos, egresados, "L"c)))
+        Assert.Empty(Inicia_Insercion_Lista_MELAA(Nothing, alumnos, egresados, "L"c))
     End Sub
 
     <Fact>
