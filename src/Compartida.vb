@@ -45,9 +45,9 @@ Module Compartida
         ' Any exception returns False, such as a year that Date does not accept. Fields of
         ' informacionCOH set before the failure stay set.
         Try
-            Dim dt As Int16
+            Dim cantidadFechas As Int16
             ' This is the number of cohort dates generated, one per year going back from ACOH.
-            dt = 3 'Indica la cantidad de fechas con las que se trabajará
+            cantidadFechas = 3 'Indica la cantidad de fechas con las que se trabajará
             'Al tener cohorte decimal y entero las fechas para estos son diferentes
             'El sistema las genera automaticamente según el cohorte con el que sera realizado el calculo
             informacionCOH.yearEntero = PE_COH
@@ -76,7 +76,7 @@ Module Compartida
                 ACOH = PE_COH
             End If
             Dim j As Integer
-            For j = 0 To dt - 1
+            For j = 0 To cantidadFechas - 1
                 FCOH.AddFechaCohorte(New Date(ACOH - j, mm, dd))
             Next
 
@@ -293,7 +293,7 @@ Module Compartida
     End Function
 
     Friend Function Insertar_indicadores_lista_MEPAA(lista As List(Of Alumno), DT_ALUM_CARRERAS As DataTable, claveGrado As Char, id_pifi_reportexgeneracion As Int64) As Boolean
-        Dim Indicador As Alumno = Nothing
+        Dim alumno As Alumno = Nothing
         Dim carrera As String = ""
         Dim sexo As Char
         Dim itemCARRXSEX As CARRXSEX
@@ -302,13 +302,13 @@ Module Compartida
         If lista IsNot Nothing Then
             If lista.Count > 0 Then
                 For ctas As Integer = 0 To lista.Count - 1
-                    Indicador = lista(ctas)
+                    alumno = lista(ctas)
                     ' Only students with estado "A" that are flagged by EgresadoxcohorteShort and
                     ' found in DT_ALUM_CARRERAS are counted. Students whose Grado differs from
                     ' claveGrado are skipped.
-                    If Indicador.estado = "A" AndAlso Indicador.EgresadoxcohorteShort = True Then
-                        If Busca_ClaveUnica_AlumnosCarreras(Indicador.claveUnica, DT_ALUM_CARRERAS, sexo, carrera) = True Then
-                            If Indicador.Grado = claveGrado Then
+                    If alumno.estado = "A" AndAlso alumno.EgresadoxcohorteShort = True Then
+                        If Busca_ClaveUnica_AlumnosCarreras(alumno.claveUnica, DT_ALUM_CARRERAS, sexo, carrera) = True Then
+                            If alumno.Grado = claveGrado Then
                                 '#Carreras de la Unidad
                                 Inserta_Lista_CarrxSex(carrera, sexo, "MEPAA", lista_carrxsex)
                             End If
@@ -344,7 +344,7 @@ Module Compartida
         Return True
     End Function
     Friend Function Insertar_indicadores_lista_MELAA(ByVal lista_MELAA As List(Of Alumno), DT_ALUM_CARRERAS As DataTable, claveGrado As Char, id_pifi_reportexgeneracion As Int64) As Boolean
-        Dim Indicador As Alumno = Nothing
+        Dim alumno As Alumno = Nothing
         Dim carrera As String = ""
         Dim sexo As Char
         Dim itemCARRXSEX As CARRXSEX
@@ -353,11 +353,11 @@ Module Compartida
         If lista_MELAA IsNot Nothing Then
             If lista_MELAA.Count > 0 Then
                 For ctas As Integer = 0 To lista_MELAA.Count - 1
-                    Indicador = lista_MELAA(ctas)
-                    If Indicador.estado = "A" AndAlso Indicador.EgresadoxcohorteShort = True Then
-                        If Busca_ClaveUnica_AlumnosCarreras(Indicador.claveUnica, DT_ALUM_CARRERAS, sexo, carrera) = True Then
+                    alumno = lista_MELAA(ctas)
+                    If alumno.estado = "A" AndAlso alumno.EgresadoxcohorteShort = True Then
+                        If Busca_ClaveUnica_AlumnosCarreras(alumno.claveUnica, DT_ALUM_CARRERAS, sexo, carrera) = True Then
 
-                            If Indicador.Grado = claveGrado Then
+                            If alumno.Grado = claveGrado Then
                                 '#Carreras de la Unidad
                                 Inserta_Lista_CarrxSex(carrera, sexo, "MELAA", lista_carrxsex)
                             End If
@@ -401,7 +401,7 @@ Module Compartida
 
             ' A student appears once for each of its rows of the requested grade, so the list can
             ' hold repeats.
-            Dim carrerasSet As List(Of String) =
+            Dim clavesAlumnosCarrera As List(Of String) =
                 (From r As DataRow In DT_ALUM_CARR
                 Where r("clave_grado").ToString() = claveGrado.ToString()
                 Select CStr(r("clave_unica")).Trim()).ToList()
@@ -409,17 +409,13 @@ Module Compartida
             ' Every cycle-period row adds the same students again. The HashSet drops a repeat only
             ' if Alumno defines equality by value.
             For Each row In DT_CICL_PER.Rows
-                Dim clave_cicloPivote As String = row("clave_ciclo_escolar").ToString
-                Dim periodoPivote As String = row("periodo").ToString
-
-                For Each ClaveUnicaAlumnoCarrera As String In carrerasSet
+                For Each ClaveUnicaAlumnoCarrera As String In clavesAlumnosCarrera
                     Inserta_lista_MELAA_METLAA(ClaveUnicaAlumnoCarrera, egresadosSet, claveGrado, lista)
                 Next
             Next
             Calcula_Egreso_Informe_Rector_MELAA(DT_CICL_PER, DT_ALUM_EGRESADOS, lista)
         End If
-        Dim lista2 = lista.ToList
-        Return lista2
+        Return lista.ToList
     End Function
 
     Friend Sub Inserta_lista_MELAA_METLAA(claveUnica As String, egresados As HashSet(Of String), claveGrado As Char, ByRef lista As HashSet(Of Alumno))
@@ -438,21 +434,20 @@ Module Compartida
              ByVal DT_ALUMNOS_EGRESADOS As DataTable, ByVal fechai As String, ByVal fechaf As String) As List(Of Alumno)
 
         Dim lista As New HashSet(Of Alumno)
-        Dim egresadojes As HashSet(Of String) = New HashSet(Of String)(From r As DataRow In DT_ALUMNOS_EGRESADOS.AsEnumerable Select CStr(r("clave_unica")).Trim)
+        Dim egresadosSet As HashSet(Of String) = New HashSet(Of String)(From r As DataRow In DT_ALUMNOS_EGRESADOS.AsEnumerable Select CStr(r("clave_unica")).Trim)
 
         For Each row In DT_ALUM_CARR.Rows
             Dim clave_unica = row("clave_unica").ToString.Trim
             Dim grado = row("clave_grado").ToString
-            Inserta_lista_MEPAA_MEPTAA(clave_unica, egresadojes, grado, lista)
+            Inserta_lista_MEPAA_MEPTAA(clave_unica, egresadosSet, grado, lista)
         Next
         Calcula_Egreso_Informe_Rector_MEPAA(DT_ALUMNOS_EGRESADOS, fechai, fechaf, lista)
-        Dim lista2 = lista.ToList
-        Return lista2
+        Return lista.ToList
     End Function
 
     Friend Sub Inserta_lista_MEPAA_MEPTAA(clave_unica As String, egresadosSet As HashSet(Of String), grado As String, ByRef lista As HashSet(Of Alumno))
-        Dim es = If(egresadosSet.Contains(clave_unica), "A"c, "R"c)
-        lista.Add(New Alumno(clave_unica, es, True, False, False, grado))
+        Dim estado = If(egresadosSet.Contains(clave_unica), "A"c, "R"c)
+        lista.Add(New Alumno(clave_unica, estado, True, False, False, grado))
     End Sub
 
 
@@ -556,7 +551,7 @@ Module Compartida
     ''' </summary>
     Friend Function PIFI_Regresa_BecasOtorgadas_BD(ByVal fecha_cohorte As Date) As DataSet
         Try
-            Dim DT_BECAS_OTORG As DataSet = ConsultasSQL.RegresBecasOtorgadas(fecha_cohorte)
+            Dim DT_BECAS_OTORG As DataSet = ConsultasSQL.RegresaBecasOtorgadas(fecha_cohorte)
             If DT_BECAS_OTORG IsNot Nothing Then
                 Return DT_BECAS_OTORG
             End If
@@ -640,8 +635,6 @@ Module Compartida
     Friend Function Calcular_BecaxIndicadorxNacional_o_Internacional(indicador As String, DT As DataTable, DT_MATRICULA As DataTable, grado As String, destino_nacional As Boolean, id_pifi_reportexgeneracion As Int64) As Boolean
         Dim Carrera As String = ""
         Dim sexo As String = ""
-        Dim itemCARRXSEX As CARRXSEX : itemCARRXSEX = Nothing
-        Dim lista_carrxsex As New ArrayList
         If DT_MATRICULA IsNot Nothing AndAlso
         DT_MATRICULA.Rows.Count > 0 Then
             If DT IsNot Nothing Then

@@ -175,7 +175,7 @@ Module ConsultasSQL
         Return _consultor.Ejecutar(nombreSP, True, SqlHelper.Enumeradores.TipoResultado.DataSet, parametros)
     End Function
 
-    Friend Function RegresBecasOtorgadas(ByVal fechaCohorte As Date) As DataSet
+    Friend Function RegresaBecasOtorgadas(ByVal fechaCohorte As Date) As DataSet
         Dim nombreSP As String = "PIFI_Regresa_BecasOtorgadas"
         Dim parametros As New Dictionary(Of String, Object)
 
