@@ -18,7 +18,7 @@ Public Class FReportexBecasPosgrado
     Dim generacion As String
     Dim acohorte As String
     Dim fechaCohorte As String
-    Private Sub FReportexCOH_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub FReportexBecasPosgrado_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' Filters rows by GCOH, grado and fechaCohorte; ClearBeforeFill makes this replace any
         ' earlier rows.
         Me.PIFI_RegresaDatosReporteTableAdapter.Fill(Me.DataSet1.PIFI_RegresaDatosReporte, Me.GCOH, grado, fechaCohorte)
@@ -51,7 +51,7 @@ Public Class FReportexBecasPosgrado
         Me.Show()
     End Sub
 
-    Private Sub FNOInscritos_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
+    Private Sub FReportexBecasPosgrado_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
 
         Me.Cursor = Cursors.Arrow
         ' Parameters are only set here, after Load has refreshed, so the report is refreshed again

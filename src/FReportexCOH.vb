@@ -49,7 +49,7 @@ Public Class FReportexCOH
 
 
     End Sub
-    Private Sub FNOInscritos_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub FReportexCOH_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
         Me.Cursor = Cursors.Arrow
         ' Parameters are set in Shown, after Load has filled the data, and must precede

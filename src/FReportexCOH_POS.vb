@@ -21,7 +21,7 @@ Public Class FReportexCOH_POS
     ''' This runs inside Show, after the constructor has set GCOH, grado and fechaCohorte, so the
     ''' fill sees those values. Report parameters are set later, in Shown.
     ''' </summary>
-    Private Sub FReportexCOH_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FReportexCOH_POS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.PIFI_RegresaDatosReporteTableAdapter.Fill(Me.DataSet1.PIFI_RegresaDatosReporte, GCOH, grado, fechaCohorte)
         Me.ReportViewer1.RefreshReport()
 
@@ -54,7 +54,7 @@ Public Class FReportexCOH_POS
         Me.Show()
     End Sub
 
-    Private Sub FNOInscritos_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub FReportexCOH_POS_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Me.Cursor = Cursors.Arrow
         'Pasamos parámetros
         Pasa_Parametros_Informe()

@@ -18,7 +18,7 @@ Public Class FReportexCOH_TASAS
     ''' Runs during the first Show, after the constructor has set every field. CDate reads
     ''' fechaCohorte with the current culture and throws if the string is not a readable date.
     ''' </summary>
-    Private Sub FReportexCOH_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FReportexCOH_TASAS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.PIFI_RegresaDatosReporteTableAdapter.Fill(Me.DataSet1.PIFI_RegresaDatosReporte, GCOH, grado, CDate(fechaCohorte))
         Me.ReportViewer1.RefreshReport()
     End Sub
@@ -59,7 +59,7 @@ Public Class FReportexCOH_TASAS
     ''' <summary>
     ''' Shown fires after Load, so the parameters are set on a report whose data is already loaded.
     ''' </summary>
-    Private Sub FNOInscritos_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub FReportexCOH_TASAS_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Cursor = System.Windows.Forms.Cursors.Arrow
         Pasa_Parametros_Informe()
         Me.ReportViewer1.SetDisplayMode(DisplayMode.PrintLayout)

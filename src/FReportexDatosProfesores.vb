@@ -44,7 +44,7 @@ Public Class FReportexDatosProfesores
 
     End Sub
 
-    Private Sub FNOInscritos_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub FReportexDatosProfesores_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
         ' Shown fires after Load, so the data set is already filled when the parameters are passed
         ' here.

@@ -48,7 +48,7 @@ Public Class FReportexDatosProfesoresxCarrera
     ''' <summary>
     ''' Headers are set after Load has filled the data, and the last refresh renders both.
     ''' </summary>
-    Private Sub FNOInscritos_Shown(sender As System.Object, e As System.EventArgs) Handles MyBase.Shown
+    Private Sub FReportexDatosProfesoresxCarrera_Shown(sender As System.Object, e As System.EventArgs) Handles MyBase.Shown
         Me.Cursor = Cursors.Arrow
         Pasa_Parametros_Informe()
         ReportViewer1.SetDisplayMode(Microsoft.Reporting.WinForms.DisplayMode.PrintLayout)

@@ -60,7 +60,7 @@ Public Class FReportexInformeRector
         Me.Show()
     End Sub
 
-    Private Sub FNOInscritos_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub FReportexInformeRector_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Me.Cursor = Cursors.Arrow
         ' Parameters are set after the data load, so the report is refreshed again to render with
         ' them.

@@ -21,7 +21,7 @@ Public Class FReportexInformeRector_POS
     Dim fechaf_rector As String
     Dim fechaCohorte As String
 
-    Private Sub FReportexInformeRector_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FReportexInformeRector_POS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The data is filtered only by GCOH, grado and fechaCohorte. The rector period dates reach
         ' the report as parameters, not as query inputs. CDate throws if fechaCohorte is not a
         ' readable date in the current culture.
@@ -71,7 +71,7 @@ Public Class FReportexInformeRector_POS
     ''' Load has already filled the data, so only the parameters and the display mode remain before
     ''' the final refresh.
     ''' </summary>
-    Private Sub FNOInscritos_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub FReportexInformeRector_POS_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Cursor = System.Windows.Forms.Cursors.Arrow
         Pasa_Parametros_Informe()
         Me.ReportViewer1.SetDisplayMode(DisplayMode.PrintLayout)

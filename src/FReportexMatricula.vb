@@ -10,7 +10,7 @@ Public Class FReportexMatricula
     ''' fechaCohorte. CDate throws here if fechaCohorte does not parse as a date in the current
     ''' culture.
     ''' </summary>
-    Private Sub FxMatricula_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FReportexMatricula_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         PIFI_RegresaDatosReporteTableAdapter.Fill(Me.DataSet1.PIFI_RegresaDatosReporte, GCOH, grado, CDate(fechaCohorte))
         Me.ReportViewer1.RefreshReport()
     End Sub
@@ -38,7 +38,7 @@ Public Class FReportexMatricula
         Me.Show()
     End Sub
 
-    Private Sub FNOInscritos_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub FReportexMatricula_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         'Ya que se abrió el formulario, regresamos el cursor a su estado original
         Me.Cursor = System.Windows.Forms.Cursors.Arrow
         ' Parameters are set here, after Load has already filled and rendered once. The

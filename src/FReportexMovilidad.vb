@@ -19,7 +19,7 @@ Public Class FReportexMovilidad
     ''' Load fires on the first Show, once the constructor values are stored. The query is keyed on
     ''' GCOH, grado and fechaCohorte, and ClearBeforeFill drops rows from any earlier fill.
     ''' </summary>
-    Private Sub FReportexCOH_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub FReportexMovilidad_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.PIFI_RegresaDatosReporteTableAdapter.Fill(Me.DataSet1.PIFI_RegresaDatosReporte, GCOH, grado, fechaCohorte)
         Me.ReportViewer1.RefreshReport()
     End Sub
@@ -63,7 +63,7 @@ Public Class FReportexMovilidad
     ''' <summary>
     ''' Headers go in after Load has filled the table, and this refresh draws the finished report.
     ''' </summary>
-    Private Sub FNOInscritos_Shown(sender As System.Object, e As System.EventArgs) Handles MyBase.Shown
+    Private Sub FReportexMovilidad_Shown(sender As System.Object, e As System.EventArgs) Handles MyBase.Shown
         Me.Cursor = Cursors.Arrow
         Pasa_Parametros_Informe()
         ReportViewer1.SetDisplayMode(Microsoft.Reporting.WinForms.DisplayMode.PrintLayout)

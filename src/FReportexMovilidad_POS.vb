@@ -19,7 +19,7 @@ Public Class FReportexMovilidad_POS
     ''' Load runs on the first Show, after the constructor has stored GCOH, grado and fechaCohorte,
     ''' which filter the query. ClearBeforeFill replaces earlier rows instead of appending.
     ''' </summary>
-    Private Sub FReportexCOH_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub FReportexMovilidad_POS_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.PIFI_RegresaDatosReporteTableAdapter.Fill(Me.DataSet1.PIFI_RegresaDatosReporte, GCOH, grado, fechaCohorte)
         Me.ReportViewer1.RefreshReport()
     End Sub
@@ -65,7 +65,7 @@ Public Class FReportexMovilidad_POS
     ''' Parameters are set only after Load has filled the data, so this final refresh renders rows
     ''' and headers together.
     ''' </summary>
-    Private Sub FNOInscritos_Shown(sender As System.Object, e As System.EventArgs) Handles MyBase.Shown
+    Private Sub FReportexMovilidad_POS_Shown(sender As System.Object, e As System.EventArgs) Handles MyBase.Shown
         Me.Cursor = Cursors.Arrow
         Pasa_Parametros_Informe()
         ReportViewer1.SetDisplayMode(Microsoft.Reporting.WinForms.DisplayMode.PrintLayout)
