@@ -66,19 +66,19 @@ Public Class FReportexBecasPosgrado
 
         ' Each name must match a parameter of the embedded report. GCOH and fechaCohorte only
         ' filter the data and are not passed.
-        Dim kk As New List(Of ReportParameter)
-        kk.Add(New ReportParameter("titulo", titulo))
-        kk.Add(New ReportParameter("facultad", facultad))
-        kk.Add(New ReportParameter("nombre_facultad", nombre_facultad))
-        kk.Add(New ReportParameter("grado", grado))
-        kk.Add(New ReportParameter("semestres", semestres))
-        kk.Add(New ReportParameter("fecha_corte_entero", fecha_corte_entero))
-        kk.Add(New ReportParameter("fecha_corte_decimal", fecha_corte_decimal))
-        kk.Add(New ReportParameter("cohorte", cohorte))
-        kk.Add(New ReportParameter("pe_coh", pe_coh))
-        kk.Add(New ReportParameter("generacion", generacion))
-        kk.Add(New ReportParameter("acohorte", acohorte))
-        Me.ReportViewer1.LocalReport.SetParameters(kk)
+        Dim parametros As New List(Of ReportParameter)
+        parametros.Add(New ReportParameter("titulo", titulo))
+        parametros.Add(New ReportParameter("facultad", facultad))
+        parametros.Add(New ReportParameter("nombre_facultad", nombre_facultad))
+        parametros.Add(New ReportParameter("grado", grado))
+        parametros.Add(New ReportParameter("semestres", semestres))
+        parametros.Add(New ReportParameter("fecha_corte_entero", fecha_corte_entero))
+        parametros.Add(New ReportParameter("fecha_corte_decimal", fecha_corte_decimal))
+        parametros.Add(New ReportParameter("cohorte", cohorte))
+        parametros.Add(New ReportParameter("pe_coh", pe_coh))
+        parametros.Add(New ReportParameter("generacion", generacion))
+        parametros.Add(New ReportParameter("acohorte", acohorte))
+        Me.ReportViewer1.LocalReport.SetParameters(parametros)
     End Sub
 
 End Class

@@ -15,7 +15,7 @@ Public Class FReportexCOH
     Private Sub FReportexCOH_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The cutoff string is converted to a date under the current culture, so it must parse as
         ' one, or Load throws before the form is shown.
-        Me.PIFI_RegresaDatosReporteTableAdapter.Fill(Me.DataSet1.PIFI_RegresaDatosReporte, CType(GCOH, Decimal?), CStr(grado), CType(fechaCohorte, Date?))
+        Me.PIFI_RegresaDatosReporteTableAdapter.Fill(Me.DataSet1.PIFI_RegresaDatosReporte, GCOH, grado, fechaCohorte)
         Me.ReportViewer1.RefreshReport()
     End Sub
 

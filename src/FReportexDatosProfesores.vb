@@ -61,19 +61,13 @@ Public Class FReportexDatosProfesores
 
     Private Sub Pasa_Parametros_Informe()
 
-        Dim Paramentro1 As Microsoft.Reporting.WinForms.ReportParameter
         Dim listParam As New List(Of Microsoft.Reporting.WinForms.ReportParameter)
         ' Each name must match a parameter declared in the embedded .rdlc report.
-        Paramentro1 = New Microsoft.Reporting.WinForms.ReportParameter("titulo", Me.titulo)
-        listParam.Add(Paramentro1)
-        Paramentro1 = New Microsoft.Reporting.WinForms.ReportParameter("facultad", Me.facultad)
-        listParam.Add(Paramentro1)
-        Paramentro1 = New Microsoft.Reporting.WinForms.ReportParameter("nombre_facultad", Me.nombre_facultad)
-        listParam.Add(Paramentro1)
-        Paramentro1 = New Microsoft.Reporting.WinForms.ReportParameter("fecha", Me.fecha)
-        listParam.Add(Paramentro1)
-        Paramentro1 = New Microsoft.Reporting.WinForms.ReportParameter("pe_coh", Me.pe_coh)
-        listParam.Add(Paramentro1)
+        listParam.Add(New Microsoft.Reporting.WinForms.ReportParameter("titulo", Me.titulo))
+        listParam.Add(New Microsoft.Reporting.WinForms.ReportParameter("facultad", Me.facultad))
+        listParam.Add(New Microsoft.Reporting.WinForms.ReportParameter("nombre_facultad", Me.nombre_facultad))
+        listParam.Add(New Microsoft.Reporting.WinForms.ReportParameter("fecha", Me.fecha))
+        listParam.Add(New Microsoft.Reporting.WinForms.ReportParameter("pe_coh", Me.pe_coh))
 
         Me.ReportViewer1.LocalReport.SetParameters(listParam)
 
